@@ -1,0 +1,3 @@
+Public Class Player
+
+End Class
