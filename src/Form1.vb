@@ -686,7 +686,8 @@ Public Class Form1
         Dim number As Integer
         number = ListView.SelectedIndices(0)
         Player.Show()
-        ' The list text is the sanitized file name, and ".flv" is appended to it.
-        Player.AxWindowsMediaPlayer1.URL = TextBox_pfad.Text & "\" & ListView.Items(number).Text & ".flv"
+        ' The list text is the sanitized file name, and ".flv" is appended to it. The folder text
+        ' already ends with "\", as in the download modules.
+        Player.AxWindowsMediaPlayer1.URL = TextBox_pfad.Text & ListView.Items(number).Text & ".flv"
     End Sub
 End Class
