@@ -149,11 +149,21 @@ Public Class Form1
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        System.Diagnostics.Process.Start("http://www.sempervideo.de/bbpress/topic.php?id=1193")
+        Seite_oeffnen("http://www.sempervideo.de/bbpress/topic.php?id=1193")
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-        System.Diagnostics.Process.Start("http://www.melletix.de")
+        Seite_oeffnen("http://www.melletix.de")
+    End Sub
+
+    ' Mono's shell execute finds the desktop's opener for an address but does not start it, so
+    ' the opener is then called by name.
+    Private Sub Seite_oeffnen(ByVal adresse As String)
+        Try
+            System.Diagnostics.Process.Start(adresse)
+        Catch ex As System.ComponentModel.Win32Exception
+            System.Diagnostics.Process.Start("xdg-open", adresse)
+        End Try
     End Sub
 
     Public download_alles_abbrechen_1 As Boolean = False
