@@ -36,6 +36,7 @@ Module Download_alles
                     ' Mark the slot busy and move the row counter forward before starting, so the
                     ' next call takes the following row and a different slot.
                     download_1_fertig = False
+                    Form1.download_alles_abbrechen_1 = False
                     Form1.aktuelle_dl_nummer_alle += 1
                     Form1.ListView.Items().Item(number1_download).BackColor = Color.Transparent
                     ' Column 5 holds the link and column 0 the file name. The folder text is
@@ -47,6 +48,7 @@ Module Download_alles
                 If Not Form1.ListView.Items().Item(Form1.aktuelle_dl_nummer_alle).SubItems(3).ToString() = "Fertig" Then
                     number2_download = Form1.aktuelle_dl_nummer_alle
                     download_2_fertig = False
+                    Form1.download_alles_abbrechen_2 = False
                     Form1.aktuelle_dl_nummer_alle += 1
                     Form1.ListView.Items().Item(number2_download).BackColor = Color.Transparent
                     download_2.DownloadFileAsync(New Uri(Form1.ListView.Items().Item(number2_download).SubItems(5).Text), Form1.TextBox_pfad.Text + Form1.ListView.Items().Item(number2_download).SubItems(0).Text + ".flv")
@@ -55,6 +57,7 @@ Module Download_alles
                 If Not Form1.ListView.Items().Item(Form1.aktuelle_dl_nummer_alle).SubItems(3).ToString() = "Fertig" Then
                     number3_download = Form1.aktuelle_dl_nummer_alle
                     download_3_fertig = False
+                    Form1.download_alles_abbrechen_3 = False
                     Form1.aktuelle_dl_nummer_alle += 1
                     Form1.ListView.Items().Item(number3_download).BackColor = Color.Transparent
                     download_3.DownloadFileAsync(New Uri(Form1.ListView.Items().Item(number3_download).SubItems(5).Text), Form1.TextBox_pfad.Text + Form1.ListView.Items().Item(number3_download).SubItems(0).Text + ".flv")

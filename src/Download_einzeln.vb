@@ -21,6 +21,7 @@ Module Download_einzeln
                 ' while the slot is free, so it stays fixed for the whole download.
                 number1_download = Form1.aktuelle_dl_nummer_einzeln
                 download_1_fertig = False
+                Form1.download_einzeln_abbrechen_1 = False
                 Form1.aktuelle_dl_nummer_alle += 1
                 Form1.ListView.Items(number1_download).BackColor = Color.Transparent
                 ' Column 5 holds the URL and column 0 the file name. The folder text is joined
@@ -33,6 +34,7 @@ Module Download_einzeln
             If Form1.ListView.Items(Form1.aktuelle_dl_nummer_einzeln).SubItems(3).Text <> "Fertig" Then
                 number2_download = Form1.aktuelle_dl_nummer_einzeln
                 download_2_fertig = False
+                Form1.download_einzeln_abbrechen_2 = False
                 Form1.aktuelle_dl_nummer_alle += 1
                 Form1.ListView.Items(number2_download).BackColor = Color.Transparent
                 download_2.DownloadFileAsync(New Uri(Form1.ListView.Items(number2_download).SubItems(5).Text), Form1.TextBox_pfad.Text & Form1.ListView.Items(number2_download).SubItems(0).Text & ".flv")
@@ -42,6 +44,7 @@ Module Download_einzeln
             If Form1.ListView.Items(Form1.aktuelle_dl_nummer_einzeln).SubItems(3).Text <> "Fertig" Then
                 number3_download = Form1.aktuelle_dl_nummer_einzeln
                 download_3_fertig = False
+                Form1.download_einzeln_abbrechen_3 = False
                 Form1.aktuelle_dl_nummer_alle += 1
                 Form1.ListView.Items(number3_download).BackColor = Color.Transparent
                 download_3.DownloadFileAsync(New Uri(Form1.ListView.Items(number3_download).SubItems(5).Text), Form1.TextBox_pfad.Text & Form1.ListView.Items(number3_download).SubItems(0).Text & ".flv")
@@ -56,7 +59,7 @@ Module Download_einzeln
         Form1.ListView.Items(number1_download).SubItems(3).Text = "Fertig"
         Form1.ListView.Items(number1_download).BackColor = Color.GreenYellow
         ' This check must come after the "Fertig" assignment so that a cancel flag overrides it.
-        If Form1.download_alles_abbrechen_1 = True Then
+        If Form1.download_einzeln_abbrechen_1 = True Then
             Form1.ListView.Items(number1_download).SubItems(3).Text = "Abgebrochen"
             Form1.ListView.Items(number1_download).BackColor = Color.OrangeRed
         End If
@@ -67,7 +70,7 @@ Module Download_einzeln
         download_2_fertig = True
         Form1.ListView.Items(number2_download).SubItems(3).Text = "Fertig"
         Form1.ListView.Items(number2_download).BackColor = Color.GreenYellow
-        If Form1.download_alles_abbrechen_2 = True Then
+        If Form1.download_einzeln_abbrechen_2 = True Then
             Form1.ListView.Items(number2_download).SubItems(3).Text = "Abgebrochen"
             Form1.ListView.Items(number2_download).BackColor = Color.OrangeRed
         End If
@@ -78,7 +81,7 @@ Module Download_einzeln
         download_3_fertig = True
         Form1.ListView.Items(number3_download).SubItems(3).Text = "Fertig"
         Form1.ListView.Items(number3_download).BackColor = Color.GreenYellow
-        If Form1.download_alles_abbrechen_3 = True Then
+        If Form1.download_einzeln_abbrechen_3 = True Then
             Form1.ListView.Items(number3_download).SubItems(3).Text = "Abgebrochen"
             Form1.ListView.Items(number3_download).BackColor = Color.OrangeRed
         End If
