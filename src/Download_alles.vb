@@ -25,13 +25,14 @@ Module Download_alles
 
     ''' <summary>
     ''' Starts at most one download per call, on the first idle slot in the order 1, 2, 3, so
-    ''' filling all three slots takes three calls. Once aktuelle_dl_nummer_alle reaches
+    ''' filling all three slots takes three calls. A row that already reads "Fertig" is passed
+    ''' over: the call only moves the row counter on. Once aktuelle_dl_nummer_alle reaches
     ''' alle_downloads, nothing is started.
     ''' </summary>
     Public Sub download_berechnen()
         If Not Form1.alle_downloads = Form1.aktuelle_dl_nummer_alle Then
             If download_1_fertig = True Then
-                If Not Form1.ListView.Items().Item(Form1.aktuelle_dl_nummer_alle).SubItems(3).ToString() = "Fertig" Then
+                If Not Form1.ListView.Items().Item(Form1.aktuelle_dl_nummer_alle).SubItems(3).Text = "Fertig" Then
                     number1_download = Form1.aktuelle_dl_nummer_alle
                     ' Mark the slot busy and move the row counter forward before starting, so the
                     ' next call takes the following row and a different slot.
@@ -43,24 +44,30 @@ Module Download_alles
                     ' joined with no separator, so it must end in a backslash: "C:\Videos\" +
                     ' "clip" + ".flv" gives "C:\Videos\clip.flv".
                     download_1.DownloadFileAsync(New Uri(Form1.ListView.Items().Item(number1_download).SubItems(5).Text), Form1.TextBox_pfad.Text + Form1.ListView.Items().Item(number1_download).SubItems(0).Text + ".flv")
+                Else
+                    Form1.aktuelle_dl_nummer_alle += 1
                 End If
             ElseIf download_2_fertig = True Then
-                If Not Form1.ListView.Items().Item(Form1.aktuelle_dl_nummer_alle).SubItems(3).ToString() = "Fertig" Then
+                If Not Form1.ListView.Items().Item(Form1.aktuelle_dl_nummer_alle).SubItems(3).Text = "Fertig" Then
                     number2_download = Form1.aktuelle_dl_nummer_alle
                     download_2_fertig = False
                     Form1.download_alles_abbrechen_2 = False
                     Form1.aktuelle_dl_nummer_alle += 1
                     Form1.ListView.Items().Item(number2_download).BackColor = Color.Transparent
                     download_2.DownloadFileAsync(New Uri(Form1.ListView.Items().Item(number2_download).SubItems(5).Text), Form1.TextBox_pfad.Text + Form1.ListView.Items().Item(number2_download).SubItems(0).Text + ".flv")
+                Else
+                    Form1.aktuelle_dl_nummer_alle += 1
                 End If
             ElseIf download_3_fertig = True Then
-                If Not Form1.ListView.Items().Item(Form1.aktuelle_dl_nummer_alle).SubItems(3).ToString() = "Fertig" Then
+                If Not Form1.ListView.Items().Item(Form1.aktuelle_dl_nummer_alle).SubItems(3).Text = "Fertig" Then
                     number3_download = Form1.aktuelle_dl_nummer_alle
                     download_3_fertig = False
                     Form1.download_alles_abbrechen_3 = False
                     Form1.aktuelle_dl_nummer_alle += 1
                     Form1.ListView.Items().Item(number3_download).BackColor = Color.Transparent
                     download_3.DownloadFileAsync(New Uri(Form1.ListView.Items().Item(number3_download).SubItems(5).Text), Form1.TextBox_pfad.Text + Form1.ListView.Items().Item(number3_download).SubItems(0).Text + ".flv")
+                Else
+                    Form1.aktuelle_dl_nummer_alle += 1
                 End If
             End If
         End If

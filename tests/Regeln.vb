@@ -84,6 +84,11 @@ Public Class Regeln
                      f.Button_einzeln_downloaden.PerformClick()
                      WartenBis(AddressOf AlleFrei)
                      Assert.Equal("Fertig", Status(f, 0))
+                     ' Download all passes over it too, and goes on to the next row.
+                     Hinzufuegen(f, "Pb4Xe7rGm0Q")
+                     f.Button_alle_downloaden.PerformClick()
+                     WartenBis(Function() Status(f, 1) = "Fertig")
+                     WartenBis(AddressOf AlleFrei)
                      Assert.False(IO.File.Exists(datei))
                  End Sub)
     End Sub
