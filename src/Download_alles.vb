@@ -75,11 +75,12 @@ Module Download_alles
 
     Public Sub download_1_DownloadFileCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles download_1.DownloadFileCompleted
         ' The slot is freed first. The row is set to Fertig/green and then switched to
-        ' Abgebrochen/red when this slot's cancel flag is set. Either way the row ends up checked.
+        ' Abgebrochen/red when this slot's cancel flag is set or the download failed. Either way
+        ' the row ends up checked.
         download_1_fertig = True
         Form1.ListView.Items().Item(number1_download).SubItems(3).Text = "Fertig"
         Form1.ListView.Items().Item(number1_download).BackColor = Color.GreenYellow
-        If Form1.download_alles_abbrechen_1 = True Then
+        If Form1.download_alles_abbrechen_1 = True OrElse e.Error IsNot Nothing Then
             Form1.ListView.Items().Item(number1_download).SubItems(3).Text = "Abgebrochen"
             Form1.ListView.Items().Item(number1_download).BackColor = Color.OrangeRed
         End If
@@ -89,7 +90,7 @@ Module Download_alles
         download_2_fertig = True
         Form1.ListView.Items().Item(number2_download).SubItems(3).Text = "Fertig"
         Form1.ListView.Items().Item(number2_download).BackColor = Color.GreenYellow
-        If Form1.download_alles_abbrechen_2 = True Then
+        If Form1.download_alles_abbrechen_2 = True OrElse e.Error IsNot Nothing Then
             Form1.ListView.Items().Item(number2_download).SubItems(3).Text = "Abgebrochen"
             Form1.ListView.Items().Item(number2_download).BackColor = Color.OrangeRed
         End If
@@ -99,7 +100,7 @@ Module Download_alles
         download_3_fertig = True
         Form1.ListView.Items().Item(number3_download).SubItems(3).Text = "Fertig"
         Form1.ListView.Items().Item(number3_download).BackColor = Color.GreenYellow
-        If Form1.download_alles_abbrechen_3 = True Then
+        If Form1.download_alles_abbrechen_3 = True OrElse e.Error IsNot Nothing Then
             Form1.ListView.Items().Item(number3_download).SubItems(3).Text = "Abgebrochen"
             Form1.ListView.Items().Item(number3_download).BackColor = Color.OrangeRed
         End If

@@ -58,8 +58,9 @@ Module Download_einzeln
         download_1_fertig = True
         Form1.ListView.Items(number1_download).SubItems(3).Text = "Fertig"
         Form1.ListView.Items(number1_download).BackColor = Color.GreenYellow
-        ' This check must come after the "Fertig" assignment so that a cancel flag overrides it.
-        If Form1.download_einzeln_abbrechen_1 = True Then
+        ' This check must come after the "Fertig" assignment so that a cancel flag or a failed
+        ' download overrides it.
+        If Form1.download_einzeln_abbrechen_1 = True OrElse e.Error IsNot Nothing Then
             Form1.ListView.Items(number1_download).SubItems(3).Text = "Abgebrochen"
             Form1.ListView.Items(number1_download).BackColor = Color.OrangeRed
         End If
@@ -70,7 +71,7 @@ Module Download_einzeln
         download_2_fertig = True
         Form1.ListView.Items(number2_download).SubItems(3).Text = "Fertig"
         Form1.ListView.Items(number2_download).BackColor = Color.GreenYellow
-        If Form1.download_einzeln_abbrechen_2 = True Then
+        If Form1.download_einzeln_abbrechen_2 = True OrElse e.Error IsNot Nothing Then
             Form1.ListView.Items(number2_download).SubItems(3).Text = "Abgebrochen"
             Form1.ListView.Items(number2_download).BackColor = Color.OrangeRed
         End If
@@ -81,7 +82,7 @@ Module Download_einzeln
         download_3_fertig = True
         Form1.ListView.Items(number3_download).SubItems(3).Text = "Fertig"
         Form1.ListView.Items(number3_download).BackColor = Color.GreenYellow
-        If Form1.download_einzeln_abbrechen_3 = True Then
+        If Form1.download_einzeln_abbrechen_3 = True OrElse e.Error IsNot Nothing Then
             Form1.ListView.Items(number3_download).SubItems(3).Text = "Abgebrochen"
             Form1.ListView.Items(number3_download).BackColor = Color.OrangeRed
         End If

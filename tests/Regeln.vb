@@ -94,6 +94,24 @@ Public Class Regeln
     End Sub
 
     <Fact>
+    Public Sub Ein_Download_der_scheitert_endet_nicht_als_Fertig()
+        MitForm1(Sub(f, ordner)
+                     Hinzufuegen(f, "Hq2Vn8sKd5M")
+                     ' The download folder is gone before the download starts.
+                     IO.Directory.Delete(ordner)
+                     f.ListView.Items(0).Checked = True
+                     f.Button_einzeln_downloaden.PerformClick()
+                     WartenBis(AddressOf AlleFrei)
+                     Assert.Equal("Abgebrochen", Status(f, 0))
+                     f.ListView.Items(0).Checked = False
+                     f.Button_alle_downloaden.PerformClick()
+                     WartenBis(Function() f.ListView.Items(0).Checked)
+                     Assert.Equal("Abgebrochen", Status(f, 0))
+                     Assert.Equal(Color.OrangeRed, f.ListView.Items(0).BackColor)
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Nach_Stop_werden_neue_Downloads_fertig()
         MitForm1(Sub(f, ordner)
                      f.Button_stop.PerformClick()
