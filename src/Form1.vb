@@ -535,7 +535,7 @@ Public Class Form1
                         If beim_BGW_ein_fehler_aufgetreten_playlist = True Then
                             beim_BGW_ein_fehler_aufgetreten_playlist = False
                             ProgressBar1.Maximum = 1
-                            ProgressBar1.Value = sempervideo_helping + 1
+                            ProgressBar1.Value = 1
                             Exit Sub
                         End If
 
@@ -558,7 +558,7 @@ Public Class Form1
                             If beim_BGW_ein_fehler_aufgetreten_playlist = True Then
                                 beim_BGW_ein_fehler_aufgetreten_playlist = False
                                 ProgressBar1.Maximum = 1
-                                ProgressBar1.Value = sempervideo_helping + 1
+                                ProgressBar1.Value = 1
                                 Exit Sub
                             End If
                         Catch ex As Exception
