@@ -77,7 +77,7 @@ Public Class Form1
         TextBox_pfad.Text = FolderBrowserDialog.SelectedPath & "\"
     End Sub
 
-    Private Sub Button_einzelne_löschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_einzeln_löschen.Click
+    Private Sub Button_einzeln_löschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_einzeln_löschen.Click
         ' Always removes the first checked index, because the remaining indices shift after each
         ' removal.
         While ListView.CheckedIndices.Count <> 0
@@ -89,7 +89,7 @@ Public Class Form1
         ListView.Items.Clear()
     End Sub
 
-    Private Sub Button_einzelne_downloaden_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_einzeln_downloaden.Click
+    Private Sub Button_einzeln_downloaden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_einzeln_downloaden.Click
         ' count = count - 1 undoes the Next step, so the same checked index is tried again after a
         ' one-second wait until one of the three fertig flags is True.
         For count = 0 To ListView.CheckedIndices.Count - 1
@@ -111,13 +111,13 @@ Public Class Form1
     End Sub
 
 
-    Private Sub Button_alle_downloaden_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_alle_downloaden.Click
+    Private Sub Button_alle_downloaden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_alle_downloaden.Click
         alle_downloads = ListView.Items.Count
         aktuelle_dl_nummer_alle = 0
         Timer_alle.Start()
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_alle.Tick
+    Private Sub Timer_alle_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_alle.Tick
         ' Stops only once aktuelle_dl_nummer_alle is greater than alle_downloads. The >= still
         ' calls when they are equal. Example: with 3 items, it calls while the counter is 0 to 3.
         ' The designer sets one tick per 1000 ms.
@@ -191,7 +191,7 @@ Public Class Form1
         download_einzeln_abbrechen_3 = True
     End Sub
 
-    Private Sub Button_pause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_stop.Click
+    Private Sub Button_stop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_stop.Click
         Download_alles.download_1.CancelAsync()
         download_alles_abbrechen_1 = True
         Download_alles.download_2.CancelAsync()
