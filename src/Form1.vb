@@ -13,10 +13,10 @@ Public Class Form1
 
 
     'Downloadlink ermitteln
-    Private start_DL_url As String
-    Private start_DL_url_sempervideo As String
-    Private Name_des_downloads_1 As String
-    Private Name_des_downloads_2 As String
+    Private Text_der_seite As String
+    Private Text_der_sempervideo_seite As String
+    Private Id_des_videos As String
+    Private Token_des_videos As String
     Private end_DL_url As String
 
 
@@ -34,7 +34,7 @@ Public Class Form1
     Private WeiterGehts As Boolean = False
     Private ms As Integer
 
-    Dim Sizes As Double
+    Dim Größe_in_MB As Double
 
     Private WithEvents ContextMenu1 As New ContextMenu
 
@@ -316,10 +316,10 @@ Public Class Form1
                         Exit Sub
                     End If
 
-                    ' The whole page text goes into start_DL_url, the input for BGW_playlist_2.
+                    ' The whole page text goes into Text_der_seite, the input for BGW_playlist_2.
                     ' The response is closed once it is read.
                     reader_add = New System.IO.StreamReader(response_add.GetResponseStream)
-                    start_DL_url = reader_add.ReadToEnd
+                    Text_der_seite = reader_add.ReadToEnd
                     response_add.Close()
 
                     With Me
@@ -362,7 +362,7 @@ Public Class Form1
                         item.SubItems.Add(help_int)
                         item.SubItems.Add(Name_des_herstellers)
                         item.SubItems.Add("Bereit")
-                        item.SubItems.Add(Sizes & " MB")
+                        item.SubItems.Add(Größe_in_MB & " MB")
                         item.SubItems.Add(end_DL_url)
 
                         ProgressBar1.Value = 1
@@ -390,7 +390,7 @@ Public Class Form1
                 End If
 
                 reader_add = New System.IO.StreamReader(response_add.GetResponseStream)
-                start_DL_url = reader_add.ReadToEnd
+                Text_der_seite = reader_add.ReadToEnd
                 response_add.Close()
 
                 With Me
@@ -422,7 +422,7 @@ Public Class Form1
                     item.SubItems.Add(help_int)
                     item.SubItems.Add(Name_des_herstellers)
                     item.SubItems.Add("Bereit")
-                    item.SubItems.Add(Sizes & " MB")
+                    item.SubItems.Add(Größe_in_MB & " MB")
                     item.SubItems.Add(end_DL_url)
 
                     ProgressBar1.Value = 1
@@ -484,7 +484,7 @@ Public Class Form1
                 End If
 
                 reader_add = New System.IO.StreamReader(response_add.GetResponseStream)
-                start_DL_url_sempervideo = reader_add.ReadToEnd
+                Text_der_sempervideo_seite = reader_add.ReadToEnd
                 response_add.Close()
 
                 Dim Pos As Integer
@@ -494,15 +494,15 @@ Public Class Form1
                 ' is left, InStr gives 0 and Pos becomes 22, which is below helping_pos, so the
                 ' loop ends with helpings equal to the marker count. With no marker at all,
                 ' helping_pos is 24 and Pos 25, so one pass still runs and helpings is 1.
-                Dim helping_pos As Integer = InStr(Pos + 1, start_DL_url_sempervideo, "<!-- Smart Youtube -->") + 24
+                Dim helping_pos As Integer = InStr(Pos + 1, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 24
 
 
-                Pos = InStr(Pos + 1, start_DL_url_sempervideo, "<!-- Smart Youtube -->") + 25
+                Pos = InStr(Pos + 1, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 25
                 helpings = 0
 
 
                 While helping_pos <= Pos
-                    Pos = InStr(Pos + 1, start_DL_url_sempervideo, "<!-- Smart Youtube -->") + 22
+                    Pos = InStr(Pos + 1, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 22
                     helpings = helpings + 1
 
 
@@ -515,11 +515,11 @@ Public Class Form1
                         ' character. The length End_Pos - Strainglength leaves out the character
                         ' just before "amp". Example: id at 1000 and "amp" at 1012 give End_Pos
                         ' 1011, so Mid takes 11 characters, 1000 to 1010.
-                        Strart_Pos = InStr(i, start_DL_url_sempervideo, "<!-- Smart Youtube -->") + 24
-                        Strainglength = InStr(Strart_Pos, start_DL_url_sempervideo, "http://www.youtube.com/v/") + 25
-                        End_Pos = InStr(Strart_Pos, start_DL_url_sempervideo, "amp") - 1
+                        Strart_Pos = InStr(i, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 24
+                        Strainglength = InStr(Strart_Pos, Text_der_sempervideo_seite, "http://www.youtube.com/v/") + 25
+                        End_Pos = InStr(Strart_Pos, Text_der_sempervideo_seite, "amp") - 1
                         sub_item_pos = End_Pos - Strainglength
-                        help_string_2 = Mid(start_DL_url_sempervideo, Strainglength, sub_item_pos)
+                        help_string_2 = Mid(Text_der_sempervideo_seite, Strainglength, sub_item_pos)
                         str = "http://www.youtube.com/watch?v=" & help_string_2
 
                         httpURL_add = New Uri(str)
@@ -541,7 +541,7 @@ Public Class Form1
 
                         reader_add = New System.IO.StreamReader(response_add.GetResponseStream)
 
-                        start_DL_url = reader_add.ReadToEnd
+                        Text_der_seite = reader_add.ReadToEnd
                         response_add.Close()
 
                         ' The next marker search starts past this video. This runs before the
@@ -587,7 +587,7 @@ Public Class Form1
                         item.SubItems.Add(count_items)
                         item.SubItems.Add(Name_des_herstellers)
                         item.SubItems.Add("Bereit")
-                        item.SubItems.Add(Sizes & " MB")
+                        item.SubItems.Add(Größe_in_MB & " MB")
                         item.SubItems.Add(end_DL_url)
 
                         ProgressBar1.Value = sempervideo_helping + 1
@@ -625,7 +625,7 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Parses start_DL_url, the page text read by the caller, into Name_des_videos,
+    ''' Parses Text_der_seite, the page text read by the caller, into Name_des_videos,
     ''' Name_des_herstellers and end_DL_url, then asks for the file size. Any exception only sets
     ''' the shared error flag, which the caller checks and resets.
     ''' </summary>
@@ -645,37 +645,37 @@ Public Class Form1
             ' InStr hit plus 28 is the first title character. If the description tag is missing,
             ' InStr gives 0, End_Pos_5 is -6 and the negative length makes Mid throw, which sets
             ' the error flag.
-            Dim start_Pos_5 As Integer = (InStr(start_DL_url, "<meta name=" & Chr(34) & "title" & Chr(34) & " content=" & Chr(34)) + 28)
-            Dim End_Pos_5 As Integer = (InStr(start_DL_url, "<meta name=" & Chr(34) & "description" & Chr(34) & " content=" & Chr(34))) - 6
+            Dim start_Pos_5 As Integer = (InStr(Text_der_seite, "<meta name=" & Chr(34) & "title" & Chr(34) & " content=" & Chr(34)) + 28)
+            Dim End_Pos_5 As Integer = (InStr(Text_der_seite, "<meta name=" & Chr(34) & "description" & Chr(34) & " content=" & Chr(34))) - 6
             Dim Sub_String_Length_1 As Integer = (End_Pos_5 - start_Pos_5)
-            Name_des_videos = Mid(start_DL_url, start_Pos_5, Sub_String_Length_1)
+            Name_des_videos = Mid(Text_der_seite, start_Pos_5, Sub_String_Length_1)
 
             ' 21 is the length of the searched prefix up to and including the opening quote. The
             ' uploader name runs from there to the next "';".
-            pos_3 = (InStr(start_DL_url, ("var watchUsername = '")) + 21)
-            pos_4 = (InStr(pos_3, start_DL_url, "';"))
+            pos_3 = (InStr(Text_der_seite, ("var watchUsername = '")) + 21)
+            pos_4 = (InStr(pos_3, Text_der_seite, "';"))
             pos_5 = (pos_4 - pos_3)
-            Name_des_herstellers = Mid(start_DL_url, pos_3, pos_5)
+            Name_des_herstellers = Mid(Text_der_seite, pos_3, pos_5)
 
 
             ' 41 is the length of the embed prefix, so pos_1 is the first character of the video
             ' id. The id ends where the "&hl=de&fs=1';" suffix starts.
-            pos_1 = (InStr(start_DL_url, ("var embedUrl = 'http://www.youtube.com/v/")) + 41)
-            pos_2 = (InStr(pos_1, start_DL_url, ("&hl=de&fs=1';")))
+            pos_1 = (InStr(Text_der_seite, ("var embedUrl = 'http://www.youtube.com/v/")) + 41)
+            pos_2 = (InStr(pos_1, Text_der_seite, ("&hl=de&fs=1';")))
             pos_6 = pos_2 - pos_1
-            Name_des_downloads_1 = (Mid(start_DL_url, pos_1, pos_6))
+            Id_des_videos = (Mid(Text_der_seite, pos_1, pos_6))
 
             ' The search for "t=" starts at the end of the embed id, so an earlier "t=" in the
             ' page is not taken. The +2 skips "t=", and the value is cut just before the encoded
             ' "%3D".
-            pos_1 = (InStr(pos_2, start_DL_url, ("t="))) + 2
-            pos_2 = (InStr(pos_1, start_DL_url, ("%3D")))
+            pos_1 = (InStr(pos_2, Text_der_seite, ("t="))) + 2
+            pos_2 = (InStr(pos_1, Text_der_seite, ("%3D")))
             pos_6 = pos_2 - pos_1
-            Name_des_downloads_2 = (Mid(start_DL_url, pos_1, pos_6))
+            Token_des_videos = (Mid(Text_der_seite, pos_1, pos_6))
 
             ' Every qualy except the empty one starts with "%3D", which puts back the characters
             ' the t value was cut before. Low quality adds nothing, so no fmt parameter is sent.
-            end_DL_url = "http://www.youtube.com/get_video?video_id=" & Name_des_downloads_1 & "&t=" & Name_des_downloads_2 & qualy
+            end_DL_url = "http://www.youtube.com/get_video?video_id=" & Id_des_videos & "&t=" & Token_des_videos & qualy
             Dim req As HttpWebRequest = DirectCast(WebRequest.Create(end_DL_url), HttpWebRequest)
             ' GetResponse throws after 5000 ms without an answer. The catch below turns that into
             ' the error flag.
@@ -684,7 +684,7 @@ Public Class Form1
             Dim resp As HttpWebResponse = DirectCast(req.GetResponse(), HttpWebResponse)
             ' The body is not read; only ContentLength is used. Example: 5,000,000 bytes / 1024 /
             ' 1024 = 4.768..., rounded to 4.77 MB.
-            Sizes = System.Math.Round(resp.ContentLength / 1024 / 1024, 2) ' MB Size
+            Größe_in_MB = System.Math.Round(resp.ContentLength / 1024 / 1024, 2) ' MB Size
             resp.Close()
 
         Catch ex2 As Exception
