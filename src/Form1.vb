@@ -239,9 +239,6 @@ Public Class Form1
         Me.Close()
     End Sub
 
-    Dim help_string_2 As String
-    Dim help_int As Integer
-
     Private httpURL_add As Object
     Private request_add As System.Net.HttpWebRequest
     Private response_add As System.Net.HttpWebResponse
@@ -278,8 +275,6 @@ Public Class Form1
         ProgressBar1.Maximum = 1
         ProgressBar1.Value = 0
 
-        Dim help_int As Integer
-
         Try
             If TextBox_pfad.Text <> "" Then
 
@@ -288,13 +283,9 @@ Public Class Form1
                 ' character after the last "/". Example: "/" at index 30 gives Mid start 32, the
                 ' 0-based character 31. At most 12 characters are taken.
                 If ComboBox_link.Text.Contains("#play/") Then
-                    Dim help_array As String
-                    help_array = ComboBox_link.Text
-                    Dim Strungle_string As String
                     Dim lastIndex As Integer
-                    Strungle_string = help_array
-                    lastIndex = Strungle_string.LastIndexOf("/")
-                    ComboBox_link.Text = "http://www.youtube.com/watch?v=" & Mid(Strungle_string, lastIndex + 2, 12)
+                    lastIndex = ComboBox_link.Text.LastIndexOf("/")
+                    ComboBox_link.Text = "http://www.youtube.com/watch?v=" & Mid(ComboBox_link.Text, lastIndex + 2, 12)
 
 
                     httpURL_add = New Uri(ComboBox_link.Text)
@@ -358,8 +349,7 @@ Public Class Form1
                         item = ListView.Items.Add(Name_des_videos)
                         ' The number is the list count right after adding, so it is the 1-based
                         ' position at that moment. Deleting items does not renumber it.
-                        help_int = ListView.Items.Count
-                        item.SubItems.Add(help_int)
+                        item.SubItems.Add(ListView.Items.Count)
                         item.SubItems.Add(Name_des_herstellers)
                         item.SubItems.Add("Bereit")
                         item.SubItems.Add(Größe_in_MB & " MB")
@@ -418,8 +408,7 @@ Public Class Form1
                     Next
 
                     item = ListView.Items.Add(Name_des_videos)
-                    help_int = ListView.Items.Count
-                    item.SubItems.Add(help_int)
+                    item.SubItems.Add(ListView.Items.Count)
                     item.SubItems.Add(Name_des_herstellers)
                     item.SubItems.Add("Bereit")
                     item.SubItems.Add(Größe_in_MB & " MB")
@@ -456,12 +445,12 @@ Public Class Form1
 
 
         Dim i As Integer
-        Dim Strart_Pos As Integer
+        Dim Start_Pos As Integer
         Dim End_Pos As Integer
-        Dim Strainglength As Integer
-        Dim str As String
-        Dim help_string_2 As String
-        Dim sub_item_pos As Integer
+        Dim Id_Pos As Integer
+        Dim Video_link As String
+        Dim Video_id As String
+        Dim Id_laenge As Integer
 
         Try
             If TextBox_pfad.Text <> "" Then
@@ -489,40 +478,40 @@ Public Class Form1
 
                 Dim Pos As Integer
                 Pos = 0
-                Dim helpings As Integer
+                Dim Anzahl_videos As Integer
                 ' 22 is the marker length. Each pass jumps to the next marker plus 22. When none
-                ' is left, InStr gives 0 and Pos becomes 22, which is below helping_pos, so the
-                ' loop ends with helpings equal to the marker count. With no marker at all,
-                ' helping_pos is 24 and Pos 25, so one pass still runs and helpings is 1.
-                Dim helping_pos As Integer = InStr(Pos + 1, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 24
+                ' is left, InStr gives 0 and Pos becomes 22, which is below Erste_Pos, so the
+                ' loop ends with Anzahl_videos equal to the marker count. With no marker at all,
+                ' Erste_Pos is 24 and Pos 25, so one pass still runs and Anzahl_videos is 1.
+                Dim Erste_Pos As Integer = InStr(Pos + 1, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 24
 
 
                 Pos = InStr(Pos + 1, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 25
-                helpings = 0
+                Anzahl_videos = 0
 
 
-                While helping_pos <= Pos
+                While Erste_Pos <= Pos
                     Pos = InStr(Pos + 1, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 22
-                    helpings = helpings + 1
+                    Anzahl_videos = Anzahl_videos + 1
 
 
                 End While
 
-                ProgressBar1.Maximum = helpings
-                For sempervideo_helping = 0 To helpings - 1 Step 1
+                ProgressBar1.Maximum = Anzahl_videos
+                For Video_nummer = 0 To Anzahl_videos - 1 Step 1
                     Try
-                        ' 25 is the length of the embed prefix, so Strainglength is the first id
-                        ' character. The length End_Pos - Strainglength leaves out the character
+                        ' 25 is the length of the embed prefix, so Id_Pos is the first id
+                        ' character. The length End_Pos - Id_Pos leaves out the character
                         ' just before "amp". Example: id at 1000 and "amp" at 1012 give End_Pos
                         ' 1011, so Mid takes 11 characters, 1000 to 1010.
-                        Strart_Pos = InStr(i, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 24
-                        Strainglength = InStr(Strart_Pos, Text_der_sempervideo_seite, "http://www.youtube.com/v/") + 25
-                        End_Pos = InStr(Strart_Pos, Text_der_sempervideo_seite, "amp") - 1
-                        sub_item_pos = End_Pos - Strainglength
-                        help_string_2 = Mid(Text_der_sempervideo_seite, Strainglength, sub_item_pos)
-                        str = "http://www.youtube.com/watch?v=" & help_string_2
+                        Start_Pos = InStr(i, Text_der_sempervideo_seite, "<!-- Smart Youtube -->") + 24
+                        Id_Pos = InStr(Start_Pos, Text_der_sempervideo_seite, "http://www.youtube.com/v/") + 25
+                        End_Pos = InStr(Start_Pos, Text_der_sempervideo_seite, "amp") - 1
+                        Id_laenge = End_Pos - Id_Pos
+                        Video_id = Mid(Text_der_sempervideo_seite, Id_Pos, Id_laenge)
+                        Video_link = "http://www.youtube.com/watch?v=" & Video_id
 
-                        httpURL_add = New Uri(str)
+                        httpURL_add = New Uri(Video_link)
                         request_add = CType(WebRequest.Create(httpURL_add), System.Net.HttpWebRequest)
 
                         request_add.Method = "GET"
@@ -583,14 +572,13 @@ Public Class Form1
                         Next
 
                         item = ListView.Items.Add(Name_des_videos)
-                        Dim count_items As Integer = ListView.Items.Count
-                        item.SubItems.Add(count_items)
+                        item.SubItems.Add(ListView.Items.Count)
                         item.SubItems.Add(Name_des_herstellers)
                         item.SubItems.Add("Bereit")
                         item.SubItems.Add(Größe_in_MB & " MB")
                         item.SubItems.Add(end_DL_url)
 
-                        ProgressBar1.Value = sempervideo_helping + 1
+                        ProgressBar1.Value = Video_nummer + 1
 
                         ' Repaints the list between videos, since this loop runs on the UI thread.
                         Me.Refresh()
@@ -598,7 +586,7 @@ Public Class Form1
                     Catch ex2 As Exception
                         Continue For
                     End Try
-                Next sempervideo_helping
+                Next Video_nummer
             Else
                 MsgBox("""""ist kein gültiger Speicherort. Bitte wähle deinen Speicherort aus.")
 
@@ -643,12 +631,12 @@ Public Class Form1
             ' The title runs from just after the title meta tag up to 6 characters before the
             ' description meta tag. 28 is the length of the opening text searched for, so the
             ' InStr hit plus 28 is the first title character. If the description tag is missing,
-            ' InStr gives 0, End_Pos_5 is -6 and the negative length makes Mid throw, which sets
+            ' InStr gives 0, End_Pos_titel is -6 and the negative length makes Mid throw, which sets
             ' the error flag.
-            Dim start_Pos_5 As Integer = (InStr(Text_der_seite, "<meta name=" & Chr(34) & "title" & Chr(34) & " content=" & Chr(34)) + 28)
-            Dim End_Pos_5 As Integer = (InStr(Text_der_seite, "<meta name=" & Chr(34) & "description" & Chr(34) & " content=" & Chr(34))) - 6
-            Dim Sub_String_Length_1 As Integer = (End_Pos_5 - start_Pos_5)
-            Name_des_videos = Mid(Text_der_seite, start_Pos_5, Sub_String_Length_1)
+            Dim Start_Pos_titel As Integer = (InStr(Text_der_seite, "<meta name=" & Chr(34) & "title" & Chr(34) & " content=" & Chr(34)) + 28)
+            Dim End_Pos_titel As Integer = (InStr(Text_der_seite, "<meta name=" & Chr(34) & "description" & Chr(34) & " content=" & Chr(34))) - 6
+            Dim Titel_laenge As Integer = (End_Pos_titel - Start_Pos_titel)
+            Name_des_videos = Mid(Text_der_seite, Start_Pos_titel, Titel_laenge)
 
             ' 21 is the length of the searched prefix up to and including the opening quote. The
             ' uploader name runs from there to the next "';".
