@@ -54,17 +54,17 @@ Public Class Form1
         ' The first line of pfad.config is the folder. It already ends with "\", because every
         ' path taken from the dialog gets one appended. A missing file or an empty first line
         ' opens the folder dialog instead.
-        Path = My.Application.Info.DirectoryPath.ToString & "\pfad.config"
+        Path = My.Application.Info.DirectoryPath & "\pfad.config"
         If System.IO.File.Exists(Path) Then
-            Dim sw As System.IO.StreamReader = New StreamReader(Path)
-            Dim line As String = sw.ReadLine()
+            Dim sr As System.IO.StreamReader = New StreamReader(Path)
+            Dim line As String = sr.ReadLine()
             If line = "" Then
                 FolderBrowserDialog.ShowDialog()
                 TextBox_pfad.Text = FolderBrowserDialog.SelectedPath & "\"
-                sw.Close()
+                sr.Close()
             Else
                 TextBox_pfad.Text = line
-                sw.Close()
+                sr.Close()
             End If
         Else
             FolderBrowserDialog.ShowDialog()
@@ -210,9 +210,9 @@ Public Class Form1
 
     Private Sub Button_save_config_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_save_config.Click
         Dim FileNum As Short
-        Dim Path
+        Dim Path As String
         FileNum = FreeFile()
-        Path = My.Application.Info.DirectoryPath.ToString & "\pfad.config"
+        Path = My.Application.Info.DirectoryPath & "\pfad.config"
         ' OpenMode.Output overwrites the file. PrintLine ends the line, so ReadLine at load
         ' returns the path unchanged.
         FileOpen(FileNum, Path, OpenMode.Output)
@@ -239,10 +239,10 @@ Public Class Form1
         Me.Close()
     End Sub
 
-    Private httpURL_add As Object
+    Private httpURL_add As Uri
     Private request_add As System.Net.HttpWebRequest
     Private response_add As System.Net.HttpWebResponse
-    Private reader_add As Object
+    Private reader_add As System.IO.StreamReader
 
     Private Sub NotifyIcon1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NotifyIcon1.DoubleClick
 
